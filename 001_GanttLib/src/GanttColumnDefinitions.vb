@@ -42,7 +42,7 @@ Imports ObjectDumper
     End Sub
 
     Public Overridable Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As StreamingContext) Implements ISerializable.GetObjectData
-        info.AddValue("FixedValues", ObjectDumper.ObjectToString.Serialize(Me.List))
+        info.AddValue("FixedValues", ObjectDumper.ObjectToString.Serialize(Me.InnerList))
         System.GC.Collect()
     End Sub
 
