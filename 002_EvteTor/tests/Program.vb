@@ -1,0 +1,81 @@
+Imports System.Data.Odbc
+Imports System.IO
+Imports Xunit
+
+' The tests' own database on the SQL Server stand-in, started as the README's test command starts
+' it; the program reaches it through the dbConnString.txt written beside the test run.
+Module Program
+    Public ReadOnly Database As String = "EvteTorTest" & DateTime.Now.ToString("yyyyMMddHHmmssfff")
+    Private Started As Boolean
+
+    Public Sub UseServer(Optional ByVal Server As String = "127.0.0.1")
+        If Not Started Then
+            Dim Root As String = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", ".."))
+            Dim Start As Process = Process.Start("bash", Path.Combine(Root, "stubs", "sqlserver", "start"))
+            Start.WaitForExit()
+            Assert.Equal(0, Start.ExitCode)
+            Started = True
+        End If
+        File.WriteAllText(SettingsFile, Server & "," & Database & ",sa,sa" & vbCrLf)
+    End Sub
+
+    Public ReadOnly Property SettingsFile() As String
+        Get
+            Return Path.Combine(Application.StartupPath, "dbConnString.txt")
+        End Get
+    End Property
+
+    ' Runs a statement on the tests' database with its values as parameters.
+    Public Sub Run(ByVal Sql As String, ByVal ParamArray Values As Object())
+        UseServer()
+        Using Con As New OdbcConnection("Driver={SQL Server};Server=127.0.0.1;Database=" & Database & ";Uid=sa;Pwd=sa;")
+            Con.Open()
+            Dim Cmd As New OdbcCommand(Sql, Con)
+            For Each V As Object In Values
+                Cmd.Parameters.AddWithValue("@p", V)
+            Next
+            Cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' Acts on the first shown form that Match picks, from a timer, while the test's own call (a
+    ' modal dialog, say) runs.
+    Public Function WhenOpen(ByVal Match As Func(Of Form, Boolean), ByVal Act As Action(Of Form)) As Timer
+        Dim Watch As New Timer
+        Watch.Interval = 100
+        AddHandler Watch.Tick, Sub()
+                                   Dim Open As New List(Of Form)
+                                   For Each F As Form In Application.OpenForms
+                                       Open.Add(F)
+                                   Next
+                                   For Each F As Form In Open
+                                       If F.Visible AndAlso Match(F) Then
+                                           Watch.Stop()
+                                           Act(F)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Watch.Start()
+        Return Watch
+    End Function
+
+    Public Sub Pump(ByVal Seconds As Double, Optional ByVal Until As Func(Of Boolean) = Nothing)
+        Dim Began As DateTime = DateTime.Now
+        While (DateTime.Now - Began).TotalSeconds < Seconds AndAlso (Until Is Nothing OrElse Not Until())
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    Public Function Press(ByVal Owner As Control, ByVal Text As String) As Boolean
+        For Each C As Control In Owner.Controls
+            If TypeOf C Is Button AndAlso C.Text = Text Then
+                CType(C, Button).PerformClick()
+                Return True
+            End If
+            If Press(C, Text) Then Return True
+        Next
+        Return False
+    End Function
+End Module
