@@ -25,8 +25,8 @@ Module Program
         End Get
     End Property
 
-    ' Runs a statement on the tests' database with its values as parameters.
-    Public Sub Run(ByVal Sql As String, ByVal ParamArray Values As Object())
+    ' Runs a statement on the tests' database with its values as parameters; gives what it selects.
+    Public Function Run(ByVal Sql As String, ByVal ParamArray Values As Object()) As DataTable
         UseServer()
         Using Con As New OdbcConnection("Driver={SQL Server};Server=127.0.0.1;Database=" & Database & ";Uid=sa;Pwd=sa;")
             Con.Open()
@@ -34,9 +34,17 @@ Module Program
             For Each V As Object In Values
                 Cmd.Parameters.AddWithValue("@p", V)
             Next
-            Cmd.ExecuteNonQuery()
+            Dim Result As New DataTable
+            Result.Load(Cmd.ExecuteReader())
+            Return Result
         End Using
-    End Sub
+    End Function
+
+    ' Adds a data record and gives its num.
+    Public Function AddRecord(ByVal EngNum As String, ByVal Moment As DateTime, ByVal Column As String, ByVal Value As Object) As Integer
+        Run("insert into data (engnum, dbdate, " & Column & ") values (?, ?, ?)", EngNum, Moment, Value)
+        Return CInt(Run("select max(num) from data").Rows(0)(0))
+    End Function
 
     ' Acts on the first shown form that Match picks, from a timer, while the test's own call (a
     ' modal dialog, say) runs.

@@ -136,14 +136,14 @@ Public Class ScreenTests
     <Fact>
     Public Sub GageScreenListsPointsAndEnginesAndStudiesTheLoadedReadings()
         For Each Reading As Object() In New Object()() {New Object() {"G1", 1.01}, New Object() {"G1", 1.03}, New Object() {"G2", 1.2}, New Object() {"G2", 1.24}}
-            Run("insert into tbRepeatMLARecheck (engnum, dbdate, EXSHIM1) values (?, ?, ?)", Reading(0), DateTime.Now, Reading(1))
+            Run("insert into tbRepeatHeadHeight (engnum, dbdate, EXHEAD1) values (?, ?, ?)", Reading(0), DateTime.Now, Reading(1))
         Next
         Dim Screen As New frmGageRandR
         Try
             Screen.Show()
-            Screen.lstParts.SelectedIndex = 0
+            Screen.lstParts.SelectedIndex = 4
             Assert.Equal(16, Screen.lstPoints.Items.Count)
-            Assert.Equal("EXSHIM1", Screen.lstPoints.Items(0))
+            Assert.Equal("EXHEAD1", Screen.lstPoints.Items(0))
             Assert.Equal(New Object() {"G2", "G1"}, Screen.lstEngines.Items.Cast(Of Object).ToArray())
             Screen.lstPoints.SelectedIndex = 0
             Screen.lstEngines.SetItemChecked(0, True)

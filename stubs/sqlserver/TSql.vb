@@ -51,7 +51,7 @@ Public Module TSql
         End If
         ' SELECT … INTO t: the table is made from the select, and an identity column numbers its
         ' rows 1, 2, … in the select's order.
-        Dim Into As Match = Regex.Match(S, "^select\s+(?<list>.+?)\s+into\s+(?<table>[\w\[\]]+)\s+(?<rest>from\s.+)$", Opts)
+        Dim Into As Match = Regex.Match(S, "^select\s+(?<list>.+?)(\s+|(?<='))into\s+(?<table>[\w\[\]]+)\s+(?<rest>from\s.+)$", Opts)
         If Into.Success Then
             Dim List As String = Into.Groups("list").Value
             Dim Identity As Match = Regex.Match(List, "identity\s*\(\s*int\s*,\s*1\s*,\s*1\s*\)\s+as\s+(?<name>" & Literal & "|\S+)", Opts)

@@ -173,6 +173,7 @@ Public Class TdsSession
                     End If
                 End Using
             Catch ex As Exception
+                Console.WriteLine("error: " & ex.Message & " in: " & Statements(I))
                 Reply.ErrorMessage(50000, ex.Message)
                 Reply.Done(DoneToken, CUShort(If(InProc, 3, 2)), 0)
                 Return False
