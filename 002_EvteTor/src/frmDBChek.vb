@@ -238,7 +238,7 @@ Public Class frmDBChek
             txtDataBasename.Text = ss(1).ToString
 
             txtusername.Text = ss(2).ToString
-            txtpassword.Text = ss(3).ToString
+            txtpassword.Text = ss(3).ToString.Trim
 
             objReader.Close()
             objReader.Dispose()

@@ -10,7 +10,7 @@ Public Class frmMLAKeyPad
         For Each c As Char In Keys
             Dim key As New Button
             key.Text = c
-            key.Size = New Size(56, 48)
+            key.Size = New Size(54, 48)
             key.Font = New Font("Microsoft Sans Serif", 14.25!)
             AddHandler key.Click, AddressOf Key_Click
             pnlKeys.Controls.Add(key)

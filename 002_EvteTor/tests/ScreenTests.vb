@@ -23,7 +23,7 @@ Public Class ScreenTests
         Assert.Equal("127.0.0.1", Settings.txtServername.Text)
         Assert.Equal(Database, Settings.txtDataBasename.Text)
         Assert.Equal("sa", Settings.txtusername.Text)
-        Assert.Equal("sa", Settings.txtpassword.Text.Trim())
+        Assert.Equal("sa", Settings.txtpassword.Text)
         Assert.False(CommanVariable.dbConChk)
         Settings.Dispose()
     End Sub
