@@ -30,6 +30,9 @@ Public Class frmDBChek
                 Me.Hide()
                 Dim frm As New EvteTorMain
                 frm.ShowDialog()
+                ' Under Mono, the main window's Application.Exit ends only this modal loop, after
+                ' disposing this form; the program then ends here (not a program that hosts this screen).
+                If IsDisposed AndAlso Reflection.Assembly.GetEntryAssembly() Is GetType(frmDBChek).Assembly Then End
             End If
         Catch ex As Exception
         End Try
@@ -213,6 +216,7 @@ Public Class frmDBChek
                 Me.Hide()
                 Dim frm As New EvteTorMain
                 frm.ShowDialog()
+                If IsDisposed AndAlso Reflection.Assembly.GetEntryAssembly() Is GetType(frmDBChek).Assembly Then End
             End If
         Catch ex As Exception
 

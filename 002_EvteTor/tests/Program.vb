@@ -76,6 +76,32 @@ Module Program
         End While
     End Sub
 
+    ' Clicks the shown window named Name (a button of another process) through xdotool, at X, Y
+    ' inside it; False when none shows within 20 seconds.
+    Public Function ClickWindow(ByVal Name As String, ByVal X As Integer, ByVal Y As Integer) As Boolean
+        Dim Began As DateTime = DateTime.Now
+        While (DateTime.Now - Began).TotalSeconds < 20
+            Dim Found As String = Xdo("search --onlyvisible --name ""^" & Name & "$""")
+            If Found <> "" Then
+                Xdo("mousemove --window " & Found.Split(vbLf(0))(0) & " " & X & " " & Y & " click 1")
+                Return True
+            End If
+            Threading.Thread.Sleep(200)
+        End While
+        Return False
+    End Function
+
+    Private Function Xdo(ByVal Arguments As String) As String
+        Dim Info As New ProcessStartInfo("xdotool", Arguments)
+        Info.UseShellExecute = False
+        Info.RedirectStandardOutput = True
+        Using Run As Process = Process.Start(Info)
+            Dim Output As String = Run.StandardOutput.ReadToEnd().Trim()
+            Run.WaitForExit()
+            Return Output
+        End Using
+    End Function
+
     Public Function Press(ByVal Owner As Control, ByVal Text As String) As Boolean
         For Each C As Control In Owner.Controls
             If TypeOf C Is Button AndAlso C.Text = Text Then

@@ -134,6 +134,19 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ExitAndYesOnTheMainWindowEndTheProgram()
+        UseServer()
+        Dim Program As Process = Process.Start("mono", """" & Path.Combine(Application.StartupPath, "EvteTor.exe") & """")
+        Try
+            Assert.True(ClickWindow("Exit", 29, 25))
+            Assert.True(ClickWindow("Yes", 10, 10))
+            Assert.True(Program.WaitForExit(10000))
+        Finally
+            If Not Program.HasExited Then Program.Kill()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GageScreenListsPointsAndEnginesAndStudiesTheLoadedReadings()
         For Each Reading As Object() In New Object()() {New Object() {"G1", 1.01}, New Object() {"G1", 1.03}, New Object() {"G2", 1.2}, New Object() {"G2", 1.24}}
             Run("insert into tbRepeatHeadHeight (engnum, dbdate, EXHEAD1) values (?, ?, ?)", Reading(0), DateTime.Now, Reading(1))
