@@ -79,6 +79,22 @@ Public Class GanttGridDragTests
         Assert.Null(Invalid)
     End Sub
 
+    ' A left click makes a bool cell current and the next steps it; leaving the cell keeps it.
+    <Fact>
+    Public Sub ClickingABoolCellStepsItAndLeavingTheCellKeepsIt()
+        For Each Cell As Point In New Point() {New Point(2, 2), New Point(2, 2), New Point(3, 5)}
+            Dim Bounds As Rectangle = Grid.RectangleToScreen(Grid.GetCellBounds(Cell.Y, Cell.X))
+            Process.Start("xdotool", String.Format("mousemove {0} {1} click 1", Bounds.X + Bounds.Width \ 2, Bounds.Y + Bounds.Height \ 2)).WaitForExit()
+            Dim Started As DateTime = DateTime.Now
+            While (DateTime.Now - Started).TotalSeconds < 0.5
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
+        Next
+        Assert.Equal(True, Gantt.FieldValue(0, "Busy", 2))
+        Assert.Equal(False, Gantt.FieldValue(0, "Busy", 0))
+    End Sub
+
     ' Mono's drag reports no key state and drops nothing after a refused DragOver, so these
     ' branches get their drag events from the test itself.
     <Fact>

@@ -51,6 +51,33 @@ Public Class GanttGridTests
     End Sub
 
     <Fact>
+    Public Sub ShowsEveryRowsBoolValueFromTheFirstPaint()
+        Dim Gantt As GanttData = NewGantt()
+        Gantt.FieldValue(0, "Busy", 0) = True
+        Gantt.FieldValue(0, "Busy", 1) = True
+        Dim Grid As GanttGrid = ShowGrid(Gantt)
+        Try
+            Dim Shot As New Bitmap(Grid.Width, Grid.Height)
+            Grid.DrawToBitmap(Shot, New Rectangle(Point.Empty, Grid.Size))
+            ' The dark pixels of item A's Busy cell in a row: the box, and the tick when checked.
+            Dim Dark As Func(Of Integer, Integer) = Function(Row)
+                                                        Dim Bounds As Rectangle = Grid.GetCellBounds(Row, 2)
+                                                        Dim Count As Integer = 0
+                                                        For Y As Integer = Bounds.Top To Bounds.Bottom - 1
+                                                            For X As Integer = Bounds.Left To Bounds.Right - 1
+                                                                If Shot.GetPixel(X, Y).GetBrightness() < 0.3 Then Count += 1
+                                                            Next
+                                                        Next
+                                                        Return Count
+                                                    End Function
+            Assert.Equal(Dark(1), Dark(0))
+            Assert.True(Dark(2) < Dark(1))
+        Finally
+            Grid.FindForm().Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RebuildsItsStylesWhenTheDataIsRebuilt()
         Dim Gantt As New GanttData
         Dim Grid As GanttGrid = ShowGrid(Gantt)

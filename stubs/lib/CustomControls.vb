@@ -82,6 +82,7 @@ Namespace CustomControls
         Inherits System.Windows.Forms.DataGridBoolColumn
 
         Private privColor As Color
+        Private privEdited As Boolean
 
         Public Sub New(ByVal BackColor As Color)
             privColor = BackColor
@@ -93,7 +94,18 @@ Namespace CustomControls
             End Get
         End Property
 
+        Protected Overloads Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal displayText As String, ByVal cellIsVisible As Boolean)
+            privEdited = True
+            MyBase.Edit(source, rowNum, bounds, [readOnly], displayText, cellIsVisible)
+        End Sub
+
         Protected Overloads Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
+            ' Mono's bool column paints row 0 as the row being edited until an edit of it ends:
+            ' ending that edit before any has begun shows row 0's own value.
+            If Not privEdited Then
+                privEdited = True
+                Abort(0)
+            End If
             Using Back As New SolidBrush(privColor)
                 MyBase.Paint(g, bounds, source, rowNum, Back, foreBrush, alignToRight)
             End Using
