@@ -59,6 +59,7 @@ Public Class FixedColumnDefinitionConverter
             End If
         Catch ex As Exception
             d.Dump("ConvertFrom (Exception): " & ex.ToString)
+            Throw
         End Try
         Return MyBase.ConvertFrom(context, culture, value)
     End Function
@@ -75,6 +76,7 @@ Public Class FixedColumnDefinitionConverter
                     str = ObjectToString.Serialize(value, 2048)
                 Catch ex As Exception
                     d.Dump("ConvertTo (Exception): " & ex.ToString)
+                    Throw
                 End Try
                 Return str
             End If
@@ -90,6 +92,7 @@ Public Class FixedColumnDefinitionConverter
 
                     Catch ex As Exception
                         d.Dump("ConvertTo (Exception): " & ex.ToString)
+                        Throw
                     End Try
                     Return bytes
                 End If

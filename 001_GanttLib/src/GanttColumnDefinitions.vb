@@ -25,7 +25,7 @@ Imports ObjectDumper
                 Me.Add(v)
             Next
         Catch e As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -94,6 +94,7 @@ End Class
                 Me.Add(v)
             Next
         Catch e As Exception
+            Throw
         End Try
     End Sub
 
@@ -119,13 +120,13 @@ End Class
         Dim MyString As StringBuilder
         Dim MyIndex As Integer
         Const Size As Integer = 65536
-        ReDim MyBytes(Size)
-        MyStream = New IO.MemoryStream(MyBytes)
+        MyStream = New IO.MemoryStream(Size)
         MyString = New StringBuilder(Size)
         MyFormatter = New Formatters.Soap.SoapFormatter
         MyFormatter.Serialize(MyStream, Me.InnerList)
         MyStream.Close()
-        For MyIndex = 0 To Size - 1
+        MyBytes = MyStream.ToArray()
+        For MyIndex = 0 To MyBytes.Length - 1
             If MyBytes(MyIndex) <> 0 Then MyString.Append(Chr(MyBytes(MyIndex)))
         Next
         Serialize = MyString.ToString()
@@ -140,8 +141,7 @@ End Class
         Dim MyStream As IO.MemoryStream
         Dim MyIndex As Integer
         Dim MyObject As Object
-        Const Size As Integer = 65536
-        ReDim MyBytes(Size)
+        ReDim MyBytes(s.Length)
         For MyIndex = 0 To s.Length - 1
             MyBytes(MyIndex) = Asc(s.Chars(MyIndex))
         Next
@@ -213,12 +213,13 @@ End Class
                 Log = New FileDumper("c:\log.txt")
             End If
             Log.Dump("Deserialization Exception: " + e.Message())
+            Throw
         End Try
     End Sub
 
     Public Overridable Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As StreamingContext) Implements ISerializable.GetObjectData
         info.AddValue("privName", privName)
-        info.AddValue("privType", privType.FullName)
+        info.AddValue("privType", privType.AssemblyQualifiedName)
         info.AddValue("privHidden", privHidden)
         info.AddValue("privPreferredWidth", privPreferredWidth)
         info.AddValue("privColor", privColor.ToArgb())
@@ -234,9 +235,9 @@ End Class
         privPreferredWidth = PreferredWidth
     End Sub
 
+    Private Shared NameRandom As New Random
     Public Sub New()
-        Dim r As New Random(DateTime.Now.Millisecond)
-        privName = "ColumnName" & CStr(r.Next(0, Integer.MaxValue))
+        privName = "ColumnName" & CStr(NameRandom.Next(0, Integer.MaxValue))
         privType = GetType(String)
         privHidden = 0
         privPreferredWidth = -1
@@ -335,6 +336,7 @@ End Class
         Catch e As Exception
             Dim myLog As New FileDumper("c:\log.txt")
             myLog.Dump("Deserialization Exception: " + e.Message())
+            Throw
         End Try
     End Sub
 
@@ -346,7 +348,7 @@ End Class
 
         info.AddValue("privAllowDbNull", If(privAllowDbNull = True, -1, 0))
         info.AddValue("privReadOnly", If(privReadOnly = True, -1, 0))
-        info.AddValue("privTypeName", privDefaultValue.GetType.FullName)
+        info.AddValue("privTypeName", If(privDefaultValue Is Nothing, GetType(Object), privDefaultValue.GetType).AssemblyQualifiedName)
         info.AddValue("privDefaultValue", privDefaultValue)
     End Sub
 
@@ -428,12 +430,12 @@ End Class
                 privIsTimeColumn = 0
             End If
 
-            privIsTimeColumn = -1
             privEvaluateFunction = AddressOf DefaultEvaluate
             privInitObject = New Object
         Catch e As Exception
             Dim Log As New FileDumper("c:\log2.txt")
             Log.Dump("Deserialization Exception: " + e.Message())
+            Throw
         End Try
     End Sub
 
@@ -444,7 +446,7 @@ End Class
         MyBase.GetObjectData(info, context)
 
         info.AddValue("privNumberOfElements", privNumberOfElements)
-        info.AddValue("privTypeName", privInitialValue.GetType.FullName)
+        info.AddValue("privTypeName", If(privInitialValue Is Nothing, GetType(Object), privInitialValue.GetType).AssemblyQualifiedName)
         info.AddValue("privInitialValue", privInitialValue)
         info.AddValue("privIsTimeColumn", privIsTimeColumn)
     End Sub

@@ -317,6 +317,7 @@ Imports ObjectDumper
     End Property
     Default Public ReadOnly Property ItemName(ByVal ItemNumber As Integer) As String
         Get
+            If privItemNames Is Nothing Then Return Nothing
             If ItemNumber < 0 Or ItemNumber >= privItemNames.GetLength(0) Then Return Nothing
             Return privItemNames(ItemNumber)
         End Get

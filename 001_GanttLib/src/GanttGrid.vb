@@ -47,6 +47,7 @@ Public Class GanttGrid
             Return privGantt
         End Get
         Set(ByVal Value As GanttData)
+            If privGantt IsNot Nothing Then RemoveHandler privGantt.DataSetReady, AddressOf MakeTableStyles
             privGantt = Value
             If Value Is Nothing Then Exit Property
             ' Styles are rebuilt whenever the data set is rebuilt. If the data is not fully
@@ -236,6 +237,7 @@ Public Class GanttGrid
     Private Sub objDataGridEx_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         ' Only the right button starts a drag, so the left button keeps normal cell selection.
         If (e.Button And MouseButtons.Right) <> MouseButtons.Right Then Exit Sub
+        If privGantt Is Nothing Then Exit Sub
 
 
         Dim Row, Col As Integer

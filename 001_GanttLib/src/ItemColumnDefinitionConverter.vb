@@ -49,6 +49,7 @@ Public Class ItemColumnDefinitionConverter
             End If
         Catch ex As Exception
             d.Dump("ConvertFrom (Exception): " & ex.ToString)
+            Throw
         End Try
         Return MyBase.ConvertFrom(context, culture, value)
     End Function
@@ -65,6 +66,7 @@ Public Class ItemColumnDefinitionConverter
                     str = ObjectToString.Serialize(value, 2048)
                 Catch ex As Exception
                     d.Dump("ConvertTo (Exception): " & ex.ToString)
+                    Throw
                 End Try
                 Return str
             End If
@@ -80,6 +82,7 @@ Public Class ItemColumnDefinitionConverter
 
                     Catch ex As Exception
                         d.Dump("ConvertTo (Exception): " & ex.ToString)
+                        Throw
                     End Try
                     Return bytes
                 End If

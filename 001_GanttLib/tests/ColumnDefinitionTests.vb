@@ -56,17 +56,25 @@ Public Class ColumnDefinitionTests
         Dim FixedList As FixedColumnDefinitionList = Fixed()
         FixedList.Remove(0)
         FixedList.Add(New FixedColumnDefinition("Hour", GetType(Integer), False, Nothing, 4, True, 9, Nothing, Nothing, -1))
+        ' A column that is not a time column and has no initial value keeps both.
+        FixedList.Add(New FixedColumnDefinition("Slot", GetType(Integer), False, Nothing, 2, False, Nothing, Nothing, Nothing, -1))
         Dim FixedBack As FixedColumnDefinitionList = CType(RoundTrip(FixedList), FixedColumnDefinitionList)
-        Assert.Equal(2, FixedBack.Count)
+        Assert.Equal(3, FixedBack.Count)
         Assert.Equal("Hour", FixedBack(1).ColumnName)
         Assert.Equal(4, FixedBack(1).NumberOfElements)
         Assert.Equal(9, FixedBack(1).InitialValue)
+        Assert.True(FixedBack(1).IsTimeColumn)
+        Assert.False(FixedBack(2).IsTimeColumn)
+        Assert.Null(FixedBack(2).InitialValue)
 
-        Dim ItemsBack As ItemColumnDefinitionList = CType(RoundTrip(Items()), ItemColumnDefinitionList)
-        Assert.Equal(3, ItemsBack.Count)
+        Dim ItemList As ItemColumnDefinitionList = Items()
+        ItemList.Add(New ItemColumnDefinition("Memo", GetType(String), False, Nothing, True, Nothing, -1, False))
+        Dim ItemsBack As ItemColumnDefinitionList = CType(RoundTrip(ItemList), ItemColumnDefinitionList)
+        Assert.Equal(4, ItemsBack.Count)
         Assert.Equal("Busy", ItemsBack(0).ColumnName)
         Assert.Equal(False, ItemsBack(0).DefaultValue)
         Assert.True(ItemsBack(2).ReadOnly)
+        Assert.Null(ItemsBack(3).DefaultValue)
 
         ' The list's own SOAP text builds an equal list.
         Dim Text As String = Items().Serialize()

@@ -95,6 +95,13 @@ Public Class GanttGridDragTests
         Assert.Equal(False, Gantt.FieldValue(0, "Busy", 0))
     End Sub
 
+    <Fact>
+    Public Sub ARightClickOnAGridWithNoDataStartsNoDrag()
+        Using Empty As New DropProbe
+            Empty.RightPress()
+        End Using
+    End Sub
+
     ' Mono's drag reports no key state and drops nothing after a refused DragOver, so these
     ' branches get their drag events from the test itself.
     <Fact>
@@ -131,5 +138,9 @@ Public Class DropProbe
 
     Public Sub Drop(ByVal Source As DragDropPars, ByVal Row As Integer, ByVal Col As Integer)
         OnDragDrop(Args(Source, Row, Col, 0))
+    End Sub
+
+    Public Sub RightPress()
+        OnMouseDown(New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
     End Sub
 End Class
