@@ -24,7 +24,11 @@ Public Class EvteTorMain
     Public Function btncolors(ByVal btnno As Integer)
         lblHeading.Text = "Gage R and R"
         Dim f As New frmGageRandR
-        ' Clearing first keeps only one hosted screen in the panel at a time.
+        ' Clearing first keeps only one hosted screen in the panel at a time; the screen it held
+        ' is disposed.
+        While pnlButtom.Controls.Count > 0
+            pnlButtom.Controls(0).Dispose()
+        End While
         pnlButtom.Controls.Clear()
         ' The designer makes this form TopMost, so that is cleared before the hosted screen is
         ' shown.
@@ -57,6 +61,7 @@ Public Class EvteTorMain
             Timer1.Start()
             btncolors(1)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "MLA", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub

@@ -2,9 +2,8 @@ Imports LybraVb
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Thin pass-through to comandatasetprocess. When the process call throws, each fill method returns
-''' Nothing rather than an empty DataSet, because the exception is swallowed before the function
-''' name is assigned. Callers must check for Nothing.
+''' Thin pass-through to comandatasetprocess. When the process call throws, the exception reaches
+''' the caller.
 ''' </summary>
 Public Class comandatasetflow
     ''' <summary>
@@ -19,6 +18,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillEngNumProcess()
             fillengNumFlow = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillRankDetailDataset(ByVal engnum As String) As DataSet
@@ -27,6 +27,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillRankDetailDatasetProcess(engnum)
             fillRankDetailDataset = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillengDetailDataset( _
@@ -36,6 +37,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillengDetailDatasetProcess(Type, engnum)
             fillengDetailDataset = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillexdetailDataFlow( _
@@ -45,6 +47,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillexdetailDataProcess(engnum)
             fillexdetailDataFlow = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -60,6 +63,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillTotalDataProcess(Type, qrytyp, engnum, dte)
             fillTotalDataFlow = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillRepeatTotalDataFlow( _
@@ -69,15 +73,16 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillRepeatDataProcess(Type, qrytyp, engnum)
             fillRepeatTotalDataFlow = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     ''' <summary>
-    ''' Unlike the fill methods, this has no Try, so an exception from the process call reaches the
-    ''' caller.
+    ''' This has no Try, so an exception from the process call reaches the caller.
     ''' </summary>
     Public Function UpdateRankflow( _
     ByVal engnum As String, ByVal updateval As String, ByVal updateField As String, ByVal rankcheck As Boolean) As Integer
         Dim result As Integer = comandatasetprocessobj.UpdateRankflowprocess(engnum, updateval, updateField, rankcheck)
+        Return result
     End Function
     Public Function fillColumnNames() As DataSet
         Try
@@ -85,6 +90,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillColumnNamesProcess()
             fillColumnNames = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -99,6 +105,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillspcDataProcess(fromdte, todte, columnname)
             fillspcData = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillParetoData( _
@@ -111,6 +118,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillParetoDataProcess(fromdte, todte, columnname, type)
             fillParetoData = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillLoadListDataFlow(ByVal tblName As String, ByVal Typ As Integer) As DataSet
@@ -119,6 +127,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillLoadListProcess(tblName, Typ)
             fillLoadListDataFlow = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillLoadListDataFlowName(ByVal tblName As String) As DataSet
@@ -127,6 +136,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillLoadListProcessName(tblName)
             fillLoadListDataFlowName = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillLoadRRGridDataFlow(ByVal partType As String, ByVal tblname As String, ByVal engnum As String) As DataSet
@@ -135,6 +145,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillLoadRRGridDataProcessName(partType, tblname, engnum)
             fillLoadRRGridDataFlow = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     Public Function fillStandardCheckFlow(ByVal chkStandardType As String) As DataSet
@@ -143,6 +154,7 @@ Public Class comandatasetflow
             ds = comandatasetprocessobj.fillRepeatDataProcess(chkStandardType)
             fillStandardCheckFlow = ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -150,6 +162,7 @@ Public Class comandatasetflow
     ''' </summary>
     Public Function UpdateStandardflow(ByVal standardType As String, ByVal qrytype As Integer, ByVal lsl As Double, ByVal offset As Double, ByVal usl As Double) As Integer
         Dim result As Integer = comandatasetprocessobj.UpdateStandardflowprocess(standardType, qrytype, lsl, offset, usl)
+        Return result
     End Function
 
 End Class

@@ -17,6 +17,7 @@ Partial Public Class comandatasetprocess
             rankcheck = False
         End If
         Dim i As Integer = sqlFn.ExecuteNonquery(sqlStr)
+        Return i
     End Function
 
     Public Function fillColumnNamesProcess()
@@ -27,6 +28,7 @@ Partial Public Class comandatasetprocess
             Return ds
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
@@ -35,11 +37,12 @@ Partial Public Class comandatasetprocess
             Dim ds As New DataSet
             ' Style 111 renders dbdate as yyyy/mm/dd text, so fromdte and todte must use that same
             ' form for the string BETWEEN to match by date; both ends are inclusive. Null values
-            ' come back as 0, and on any error the caller gets Nothing.
+            ' come back as 0, and any error reaches the caller.
             Dim str As String = "select isnull(cast(" & QuoteIdentifier(columnname) & " as decimal(10,2)),'0') as " & QuoteIdentifier(columnname) & ",engnum from data where CONVERT(varchar(30), dbdate, 111) between '" & Replace(fromdte, "'", "''") & "' and '" & Replace(todte, "'", "''") & "' order by num desc"
             ds = sqlFn.ExecuteQuery(str)
             Return ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
 

@@ -45,7 +45,7 @@ Partial Public Class comandatasetprocess
             Ds = sqlFn.ExecuteQuery(txtquery)
             Return (Ds)
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
     Public Function fillLoadListProcess(ByVal tblName As String, ByVal typ As Integer)
@@ -69,6 +69,7 @@ Partial Public Class comandatasetprocess
             Return (Ds)
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
 End Class

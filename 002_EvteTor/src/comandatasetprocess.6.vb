@@ -12,6 +12,7 @@ Partial Public Class comandatasetprocess
 
 			fillLoadListProcessName = ds
 		Catch ex As Exception
+			Throw
 		End Try
 	End Function
 
@@ -25,6 +26,7 @@ Partial Public Class comandatasetprocess
 
 			fillLoadRRGridDataProcessName = ds
 		Catch ex As Exception
+			Throw
 		End Try
 	End Function
 
@@ -47,6 +49,7 @@ Partial Public Class comandatasetprocess
 
 			fillRepeatDataProcess = ds
 		Catch ex As Exception
+			Throw
 		End Try
 	End Function
 

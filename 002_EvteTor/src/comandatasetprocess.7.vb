@@ -169,7 +169,7 @@ Partial Public Class comandatasetprocess
         ' The single statement built for the chosen key and mode is sent as one command, so all
         ' points of a part change together in one statement.
         i = sqlFn.ExecuteNonquery(str)
-        Return 0
+        Return i
     End Function
 
 #End Region

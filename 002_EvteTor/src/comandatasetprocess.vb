@@ -4,8 +4,7 @@ Partial Public Class comandatasetprocess
     Dim sqlFn As New SqlFnClass
     ''' <summary>
     ''' Returns two tables in statement order: the data row with the highest num, then every
-    ''' tblRankCheck row whose Status is 'y'. The Catch is empty, so on any exception the function
-    ''' ends without a Return and the caller gets Nothing.
+    ''' tblRankCheck row whose Status is 'y'. Any exception reaches the caller.
     ''' </summary>
     Public Function fillEngNumProcess()
         Try
@@ -18,12 +17,12 @@ Partial Public Class comandatasetprocess
             Return ds
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
     ''' <summary>
-    ''' The argument is matched against num, the record number, not against engnum. If an exception
-    ''' occurs, the function ends without a Return and yields Nothing.
+    ''' The argument is matched against num, the record number, not against engnum. Any exception
+    ''' reaches the caller.
     ''' </summary>
     Public Function fillRankDetailDatasetProcess(ByVal engnum As String) As DataSet
         Dim ds As New DataSet
@@ -37,11 +36,12 @@ Partial Public Class comandatasetprocess
             ds = sqlFn.ExecuteQuery(st)
             Return ds
         Catch ex As Exception
+            Throw
         End Try
     End Function
     ''' <summary>
     ''' Type chooses the column to match: 1 means engnum, 2 means the date of dbdate, 3 means num.
-    ''' Any other value leaves cmdText unset.
+    ''' Any other value leaves cmdText unset, and running the empty command throws.
     ''' </summary>
     Public Function fillengDetailDatasetProcess(ByVal Type As Integer, ByVal engnum As String)
         Try
@@ -67,12 +67,12 @@ Partial Public Class comandatasetprocess
             ds = Me.sqlFn.ExecuteQuery(cmdText)
             Return ds
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
     ''' <summary>
-    ''' This method has no Try, so any exception reaches the caller instead of producing Nothing.
+    ''' This method has no Try, so any exception reaches the caller.
     ''' </summary>
     Public Function fillexdetailDataProcess(ByVal engnum As String) As DataSet
         Dim ds As New DataSet

@@ -219,7 +219,7 @@ Public Class frmDBChek
                 If IsDisposed AndAlso Reflection.Assembly.GetEntryAssembly() Is GetType(frmDBChek).Assembly Then End
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "MLA", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -236,16 +236,17 @@ Public Class frmDBChek
             Dim objReader As StreamReader
             objReader = File.OpenText(filename)
             Dim myvar As String = objReader.ReadToEnd()
+            objReader.Close()
+            objReader.Dispose()
             Dim Delimiter As String = ","
-            Dim ss As Object = Split(myvar, Delimiter)
+            ' The password is the rest of the line, commas included.
+            Dim ss As Object = Split(myvar, Delimiter, 4)
             txtServername.Text = ss(0).ToString
             txtDataBasename.Text = ss(1).ToString
 
             txtusername.Text = ss(2).ToString
             txtpassword.Text = ss(3).ToString.Trim
 
-            objReader.Close()
-            objReader.Dispose()
         Catch ex As Exception
 
         End Try
@@ -277,6 +278,7 @@ Public Class frmDBChek
                 Return "Driver={SQL Server};Server=" & txtServername.Text.Trim & ";Database=" & txtDataBasename.Text.Trim & ";Uid=" & txtusername.Text.Trim & ";Pwd=" & txtpassword.Text.Trim & ";"
             End If
         Catch ex As Exception
+            Throw
         End Try
     End Function
 

@@ -27,18 +27,18 @@ Public Class frmGageRandR
         lstPoints.Items.Clear()
         lstEngines.Items.Clear()
         If lstParts.SelectedIndex < 0 Then Exit Sub
-        Dim ds As DataSet = flow.fillLoadListDataFlow(TableName, CInt(Parts(lstParts.SelectedIndex, 2)))
-        If ds IsNot Nothing Then
+        Try
+            Dim ds As DataSet = flow.fillLoadListDataFlow(TableName, CInt(Parts(lstParts.SelectedIndex, 2)))
             For Each r As DataRow In ds.Tables(0).Rows
                 lstPoints.Items.Add(r(0).ToString())
             Next
-        End If
-        ds = flow.fillLoadListDataFlowName(TableName)
-        If ds IsNot Nothing Then
+            ds = flow.fillLoadListDataFlowName(TableName)
             For Each r As DataRow In ds.Tables(0).Rows
                 lstEngines.Items.Add(r("engnum").ToString())
             Next
-        End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "MLA", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub btnLoad_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnLoad.Click
@@ -49,8 +49,13 @@ Public Class frmGageRandR
             readings(engine) = New List(Of Double)
             quoted.Add("'" & Replace(engine, "'", "''") & "'")
         Next
-        Dim ds As DataSet = flow.fillLoadRRGridDataFlow(lstPoints.SelectedItem.ToString(), TableName, String.Join(",", quoted.ToArray()))
-        If ds Is Nothing Then Exit Sub
+        Dim ds As DataSet
+        Try
+            ds = flow.fillLoadRRGridDataFlow(lstPoints.SelectedItem.ToString(), TableName, String.Join(",", quoted.ToArray()))
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "MLA", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
         For Each r As DataRow In ds.Tables(0).Rows
             readings(r("engnum").ToString()).Add(CDbl(r("val")))
         Next

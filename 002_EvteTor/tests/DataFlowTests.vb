@@ -4,9 +4,13 @@ Imports Xunit
 Public Class DataFlowTests
     Private ReadOnly Flow As New comandatasetflow
     Private Shared ReadOnly Day As New DateTime(2030, 3, 4, 9, 15, 0)
+    Private Shared OtherClientsTable As Boolean
 
     Public Sub New()
         UseServer()
+        ' Another client's work table named datas, as its batch holds it, is no hindrance.
+        If Not OtherClientsTable Then Run("create table datas (x int)")
+        OtherClientsTable = True
     End Sub
 
     <Fact>
@@ -47,8 +51,8 @@ Public Class DataFlowTests
         Assert.Equal(2, ByDay.Rows.Count)
         Assert.Equal(Second, ByDay.Rows(0)("num"))
         Assert.Equal("D3'1", Flow.fillengDetailDataset(3, CStr(First)).Tables(0).Rows(0)("engnum"))
-        ' Any other type builds no statement, and the call gives Nothing.
-        Assert.Null(Flow.fillengDetailDataset(4, "D3'1"))
+        ' Any other type builds no statement, and the call throws.
+        Assert.ThrowsAny(Of Exception)(Function() Flow.fillengDetailDataset(4, "D3'1"))
     End Sub
 
     <Fact>
@@ -84,7 +88,7 @@ Public Class DataFlowTests
         Assert.Equal("B", Flow.fillTotalDataFlow(1, 2, CStr(Newer), "").Tables(0).Rows(0)(" 1"))
         Assert.Equal(3.0, Flow.fillTotalDataFlow(4, 2, CStr(Newer), "").Tables(0).Rows(0)("1"))
         Assert.Equal(2.5, Flow.fillTotalDataFlow(9, 2, CStr(Newer), "").Tables(0).Rows(0)(" 8"))
-        Assert.Null(Flow.fillTotalDataFlow(10, 1, "", "2030/07/08"))
+        Assert.ThrowsAny(Of Exception)(Function() Flow.fillTotalDataFlow(10, 1, "", "2030/07/08"))
     End Sub
 
     <Fact>
@@ -114,14 +118,14 @@ Public Class DataFlowTests
             Assert.Equal(19, Ds.Tables(0).Columns.Count)
             Assert.Equal(48, Ds.Tables(1).Columns.Count)
         Next
-        Assert.Null(Flow.fillRepeatTotalDataFlow(7, 1, "D6"))
+        Assert.ThrowsAny(Of Exception)(Function() Flow.fillRepeatTotalDataFlow(7, 1, "D6"))
     End Sub
 
     <Fact>
     Public Sub UpdateRankWritesTheFieldAndClosesTheRankCheckWhenAsked()
         Dim Num As Integer = AddRecord("D7", Day, "EXRANK3", "A")
         Run("insert into tblRankCheck (num, EngNo, Status) values (?, ?, ?)", Num, "D7", "y")
-        Flow.UpdateRankflow(CStr(Num), "B'", "EXRANK3", False)
+        Assert.Equal(1, Flow.UpdateRankflow(CStr(Num), "B'", "EXRANK3", False))
         Assert.Equal("B'", Run("select EXRANK3 from data where num = ?", Num).Rows(0)(0))
         Assert.Equal("y", Run("select Status from tblRankCheck where num = ?", Num).Rows(0)(0))
         Flow.UpdateRankflow(CStr(Num), "C", "INADJUSTMENTRANK2", True)
@@ -159,7 +163,7 @@ Public Class DataFlowTests
         Assert.Equal(2, Bore("Ex1"))
         Assert.Equal(0, Bore("Ex2"))
         Assert.Equal(1, Flow.fillParetoData("2030/11/01", "2030/11/30", "INHEAD", "NG").Tables(0).Rows(0)("IN8"))
-        Assert.Null(Flow.fillParetoData("2030/11/01", "2030/11/30", "NOPART", "NG"))
+        Assert.ThrowsAny(Of Exception)(Function() Flow.fillParetoData("2030/11/01", "2030/11/30", "NOPART", "NG"))
     End Sub
 
     <Fact>
@@ -188,27 +192,27 @@ Public Class DataFlowTests
         Assert.True(Flow.fillStandardCheckFlow("EXJOURNAL").Tables(0).Columns.Contains("INCBASE_USL1"))
         Assert.True(Flow.fillStandardCheckFlow("INHEADHEIGHT").Tables(0).Columns.Contains("EXHEAD_OFFSET2"))
         Assert.True(Flow.fillStandardCheckFlow("EXHEADBORE").Tables(0).Columns.Contains("INBORE_LSL4"))
-        Assert.Null(Flow.fillStandardCheckFlow("NOPART"))
+        Assert.ThrowsAny(Of Exception)(Function() Flow.fillStandardCheckFlow("NOPART"))
 
-        Flow.UpdateStandardflow("EXHEADBORE", 2, -0.02, 0.5, 0.03)
+        Assert.Equal(1, Flow.UpdateStandardflow("EXHEADBORE", 2, -0.02, 0.5, 0.03))
         Dim Added As DataTable = Run("select EXBORE_LSL1, INBORE_OFFSET4, INBORE_USL2, DBDATE from tbStandard_HeadBore")
         Assert.Equal(1, Added.Rows.Count)
         Assert.Equal(New Object() {-0.02, 0.5, 0.03}, New Object() {Added.Rows(0)(0), Added.Rows(0)(1), Added.Rows(0)(2)})
         Assert.Equal(DateTime.Now.Date, CDate(Added.Rows(0)(3)).Date)
 
-        Flow.UpdateStandardflow("INHEADBORE", 1, -0.1, 0.2, 0.3)
+        Assert.Equal(1, Flow.UpdateStandardflow("INHEADBORE", 1, -0.1, 0.2, 0.3))
         Dim Updated As DataRow = Run("select EXBORE_LSL1, INBORE_LSL4, INBORE_OFFSET1, INBORE_USL3 from tbStandard_HeadBore").Rows(0)
         Assert.Equal(-0.02, Updated(0))
         Assert.Equal(New Object() {-0.1, 0.2, 0.3}, New Object() {Updated(1), Updated(2), Updated(3)})
     End Sub
 
     <Fact>
-    Public Sub WithNoServerTheFillsGiveNothingAndTheUpdatesThrow()
+    Public Sub WithNoServerTheFillsAndTheUpdatesThrow()
         UseServer("127.0.0.2")
         Try
-            Assert.Null(Flow.fillengNumFlow())
-            Assert.Null(Flow.fillColumnNames())
-            Assert.Null(Flow.fillRepeatTotalDataFlow(1, 1, "D6"))
+            Assert.ThrowsAny(Of Exception)(Function() Flow.fillengNumFlow())
+            Assert.ThrowsAny(Of Exception)(Function() Flow.fillColumnNames())
+            Assert.ThrowsAny(Of Exception)(Function() Flow.fillRepeatTotalDataFlow(1, 1, "D6"))
             Assert.ThrowsAny(Of Exception)(Sub() Flow.UpdateRankflow("1", "A", "EXRANK1", False))
         Finally
             UseServer()

@@ -45,13 +45,15 @@ Public Module TSql
     Public Function Translate(ByVal Statement As String) As String
         Dim S As String = Statement.Trim()
         If Regex.IsMatch(S, "^(set|use)\b", Opts) Then Return Nothing
+        ' A #name is a temporary table of this connection alone.
+        S = Regex.Replace(S, "(?<![\w'""\]])#(\w+)", "temp.""#$1""")
         If Regex.IsMatch(S, "^create\s+table\b", Opts) Then
             S = Regex.Replace(S, "\bint\s+identity\s*\(\s*1\s*,\s*1\s*\)", "INTEGER", Opts)
             Return Regex.Replace(S, "\b(n?varchar|n?char)\s*\(\s*\d+\s*\)", "$0 COLLATE NOCASE", Opts)
         End If
         ' SELECT … INTO t: the table is made from the select, and an identity column numbers its
         ' rows 1, 2, … in the select's order.
-        Dim Into As Match = Regex.Match(S, "^select\s+(?<list>.+?)(\s+|(?<='))into\s+(?<table>[\w\[\]]+)\s+(?<rest>from\s.+)$", Opts)
+        Dim Into As Match = Regex.Match(S, "^select\s+(?<list>.+?)(\s+|(?<='))into\s+(?<table>[\w\[\].""#]+)\s+(?<rest>from\s.+)$", Opts)
         If Into.Success Then
             Dim List As String = Into.Groups("list").Value
             Dim Identity As Match = Regex.Match(List, "identity\s*\(\s*int\s*,\s*1\s*,\s*1\s*\)\s+as\s+(?<name>" & Literal & "|\S+)", Opts)
