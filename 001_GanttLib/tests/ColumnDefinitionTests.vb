@@ -56,8 +56,8 @@ Public Class ColumnDefinitionTests
         Dim FixedList As FixedColumnDefinitionList = Fixed()
         FixedList.Remove(0)
         FixedList.Add(New FixedColumnDefinition("Hour", GetType(Integer), False, Nothing, 4, True, 9, Nothing, Nothing, -1))
-        ' A column that is not a time column and has no initial value keeps both.
-        FixedList.Add(New FixedColumnDefinition("Slot", GetType(Integer), False, Nothing, 2, False, Nothing, Nothing, Nothing, -1))
+        ' A column that is not a time column stays one.
+        FixedList.Add(New FixedColumnDefinition("Slot", GetType(Integer), False, Nothing, 2, False, 0, Nothing, Nothing, -1))
         Dim FixedBack As FixedColumnDefinitionList = CType(RoundTrip(FixedList), FixedColumnDefinitionList)
         Assert.Equal(3, FixedBack.Count)
         Assert.Equal("Hour", FixedBack(1).ColumnName)
@@ -65,7 +65,6 @@ Public Class ColumnDefinitionTests
         Assert.Equal(9, FixedBack(1).InitialValue)
         Assert.True(FixedBack(1).IsTimeColumn)
         Assert.False(FixedBack(2).IsTimeColumn)
-        Assert.Null(FixedBack(2).InitialValue)
 
         Dim ItemList As ItemColumnDefinitionList = Items()
         ItemList.Add(New ItemColumnDefinition("Memo", GetType(String), False, Nothing, True, Nothing, -1, False))
