@@ -12,20 +12,14 @@ Public Class comandatasetflow
     Dim comandatasetprocessobj As New comandatasetprocess()
     Public Function fillengNumFlow() As DataSet
         Try
-            ' This DataSet is replaced by the process result on the next line, so the caller never
-            ' receives it.
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillEngNumProcess()
-            fillengNumFlow = ds
+            Return comandatasetprocessobj.fillEngNumProcess()
         Catch ex As Exception
             Throw
         End Try
     End Function
     Public Function fillRankDetailDataset(ByVal engnum As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillRankDetailDatasetProcess(engnum)
-            fillRankDetailDataset = ds
+            Return comandatasetprocessobj.fillRankDetailDatasetProcess(engnum)
         Catch ex As Exception
             Throw
         End Try
@@ -33,9 +27,7 @@ Public Class comandatasetflow
     Public Function fillengDetailDataset( _
   ByVal Type As Integer, ByVal engnum As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillengDetailDatasetProcess(Type, engnum)
-            fillengDetailDataset = ds
+            Return comandatasetprocessobj.fillengDetailDatasetProcess(Type, engnum)
         Catch ex As Exception
             Throw
         End Try
@@ -43,9 +35,7 @@ Public Class comandatasetflow
     Public Function fillexdetailDataFlow( _
   ByVal engnum As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillexdetailDataProcess(engnum)
-            fillexdetailDataFlow = ds
+            Return comandatasetprocessobj.fillexdetailDataProcess(engnum)
         Catch ex As Exception
             Throw
         End Try
@@ -59,9 +49,7 @@ Public Class comandatasetflow
     ByVal qrytyp As Integer, ByVal engnum As String, _
     ByVal dte As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillTotalDataProcess(Type, qrytyp, engnum, dte)
-            fillTotalDataFlow = ds
+            Return comandatasetprocessobj.fillTotalDataProcess(Type, qrytyp, engnum, dte)
         Catch ex As Exception
             Throw
         End Try
@@ -69,9 +57,7 @@ Public Class comandatasetflow
     Public Function fillRepeatTotalDataFlow( _
     ByVal Type As Integer, ByVal qrytyp As Integer, ByVal engnum As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillRepeatDataProcess(Type, qrytyp, engnum)
-            fillRepeatTotalDataFlow = ds
+            Return comandatasetprocessobj.fillRepeatDataProcess(Type, qrytyp, engnum)
         Catch ex As Exception
             Throw
         End Try
@@ -81,14 +67,11 @@ Public Class comandatasetflow
     ''' </summary>
     Public Function UpdateRankflow( _
     ByVal engnum As String, ByVal updateval As String, ByVal updateField As String, ByVal rankcheck As Boolean) As Integer
-        Dim result As Integer = comandatasetprocessobj.UpdateRankflowprocess(engnum, updateval, updateField, rankcheck)
-        Return result
+        Return comandatasetprocessobj.UpdateRankflowprocess(engnum, updateval, updateField, rankcheck)
     End Function
     Public Function fillColumnNames() As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillColumnNamesProcess()
-            fillColumnNames = ds
+            Return comandatasetprocessobj.fillColumnNamesProcess()
         Catch ex As Exception
             Throw
         End Try
@@ -101,9 +84,7 @@ Public Class comandatasetflow
     ByVal todte As String, _
     ByVal columnname As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillspcDataProcess(fromdte, todte, columnname)
-            fillspcData = ds
+            Return comandatasetprocessobj.fillspcDataProcess(fromdte, todte, columnname)
         Catch ex As Exception
             Throw
         End Try
@@ -114,45 +95,35 @@ Public Class comandatasetflow
     ByVal columnname As String, _
     ByVal type As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillParetoDataProcess(fromdte, todte, columnname, type)
-            fillParetoData = ds
+            Return comandatasetprocessobj.fillParetoDataProcess(fromdte, todte, columnname, type)
         Catch ex As Exception
             Throw
         End Try
     End Function
     Public Function fillLoadListDataFlow(ByVal tblName As String, ByVal Typ As Integer) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillLoadListProcess(tblName, Typ)
-            fillLoadListDataFlow = ds
+            Return comandatasetprocessobj.fillLoadListProcess(tblName, Typ)
         Catch ex As Exception
             Throw
         End Try
     End Function
     Public Function fillLoadListDataFlowName(ByVal tblName As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillLoadListProcessName(tblName)
-            fillLoadListDataFlowName = ds
+            Return comandatasetprocessobj.fillLoadListProcessName(tblName)
         Catch ex As Exception
             Throw
         End Try
     End Function
     Public Function fillLoadRRGridDataFlow(ByVal partType As String, ByVal tblname As String, ByVal engnum As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillLoadRRGridDataProcessName(partType, tblname, engnum)
-            fillLoadRRGridDataFlow = ds
+            Return comandatasetprocessobj.fillLoadRRGridDataProcessName(partType, tblname, engnum)
         Catch ex As Exception
             Throw
         End Try
     End Function
     Public Function fillStandardCheckFlow(ByVal chkStandardType As String) As DataSet
         Try
-            Dim ds As New DataSet
-            ds = comandatasetprocessobj.fillRepeatDataProcess(chkStandardType)
-            fillStandardCheckFlow = ds
+            Return comandatasetprocessobj.fillRepeatDataProcess(chkStandardType)
         Catch ex As Exception
             Throw
         End Try
@@ -161,8 +132,7 @@ Public Class comandatasetflow
     ''' As with UpdateRankflow, exceptions from the process call are not caught here.
     ''' </summary>
     Public Function UpdateStandardflow(ByVal standardType As String, ByVal qrytype As Integer, ByVal lsl As Double, ByVal offset As Double, ByVal usl As Double) As Integer
-        Dim result As Integer = comandatasetprocessobj.UpdateStandardflowprocess(standardType, qrytype, lsl, offset, usl)
-        Return result
+        Return comandatasetprocessobj.UpdateStandardflowprocess(standardType, qrytype, lsl, offset, usl)
     End Function
 
 End Class

@@ -5,12 +5,9 @@ Partial Public Class comandatasetprocess
 	'fillLoadListProcessName
 	Public Function fillLoadListProcessName(ByVal tblName As String)
 		Try
-			Dim ds As New DataSet
 			Dim sqlstr As String
 			sqlstr = "select distinct engnum from " & tblName & " order by engnum desc"
-			ds = sqlFn.ExecuteQuery(sqlstr)
-
-			fillLoadListProcessName = ds
+			Return sqlFn.ExecuteQuery(sqlstr)
 		Catch ex As Exception
 			Throw
 		End Try
@@ -19,12 +16,9 @@ Partial Public Class comandatasetprocess
 	'fillLoadRRGridDataProcessName
 	Public Function fillLoadRRGridDataProcessName(ByVal partType As String, ByVal tblname As String, ByVal engnum As String) As DataSet
 		Try
-			Dim ds As New DataSet
 			Dim sqlstr As String
             sqlstr = "select isnull(cast(" & partType & " as decimal(10,3)),'0')  as val,engnum from " & tblname & " where engnum in (" & engnum & ") order by uid desc"
-			ds = sqlFn.ExecuteQuery(sqlstr)
-
-			fillLoadRRGridDataProcessName = ds
+			Return sqlFn.ExecuteQuery(sqlstr)
 		Catch ex As Exception
 			Throw
 		End Try
@@ -33,7 +27,6 @@ Partial Public Class comandatasetprocess
 	'fillRepeatDataProcess
 	Public Function fillRepeatDataProcess(ByVal chkStandardType As String) As DataSet
 		Try
-			Dim ds As New DataSet
 			Dim sqlstr As String
 			Select Case chkStandardType
 			Case "EXSHIM", "INSHIM"
@@ -45,9 +38,7 @@ Partial Public Class comandatasetprocess
 			Case "EXHEADBORE", "INHEADBORE"
 				sqlstr = "select * from tbStandard_HeadBore"
 			End Select
-			ds = sqlFn.ExecuteQuery(sqlstr)
-
-			fillRepeatDataProcess = ds
+			Return sqlFn.ExecuteQuery(sqlstr)
 		Catch ex As Exception
 			Throw
 		End Try

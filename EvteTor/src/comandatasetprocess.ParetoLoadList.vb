@@ -4,7 +4,6 @@ Partial Public Class comandatasetprocess
 
         Try
             Dim txtquery As String
-            Dim Ds As New DataSet
             fromdte = Replace(fromdte, "'", "''")
             todte = Replace(todte, "'", "''")
             type = Replace(type, "'", "''")
@@ -42,8 +41,7 @@ Partial Public Class comandatasetprocess
 
                     txtquery = "select IN1=(select count(*)   from data  where ltrim(INSHIM1OK)='" & type & "' and  CONVERT(varchar(30), dbdate, 111)  between '" & fromdte & "' and '" & todte & "'), IN2=(select count(*)   from data  where ltrim(INSHIM2OK)='" & type & "' and  CONVERT(varchar(30), dbdate, 111)  between '" & fromdte & "' and '" & todte & "'), IN3=(select count(*)  from data  where ltrim(INSHIM3OK)='" & type & "' and  CONVERT(varchar(30), dbdate, 111)  between '" & fromdte & "' and '" & todte & "'), IN4=(select count(*)   from data  where ltrim(INSHIM4OK)='" & type & "' and  CONVERT(varchar(30), dbdate, 111)  between '" & fromdte & "' and '" & todte & "'), IN5=(select count(*)   from data  where ltrim(INSHIM5OK)='" & type & "' and  CONVERT(varchar(30), dbdate, 111)  between '" & fromdte & "' and '" & todte & "'),  IN6=(select count(*)   from data  where ltrim(INSHIM6OK)='" & type & "' and  CONVERT(varchar(30), dbdate, 111)  between '" & fromdte & "' and '" & todte & "'), IN7=(select count(*)  from data  where ltrim(INSHIM7OK)='" & type & "' and  CONVERT(varchar(30), dbdate, 111)  between '" & fromdte & "' and '" & todte & "'),  IN8=(select count(*)   from data  where ltrim(INSHIM8OK)='" & type & "' and  CONVERT(varchar(30), dbdate, 111)  between '" & fromdte & "' and '" & todte & "') "
             End Select
-            Ds = sqlFn.ExecuteQuery(txtquery)
-            Return (Ds)
+            Return sqlFn.ExecuteQuery(txtquery)
         Catch ex As Exception
             Throw
         End Try
@@ -51,7 +49,6 @@ Partial Public Class comandatasetprocess
     Public Function fillLoadListProcess(ByVal tblName As String, ByVal typ As Integer)
         Try
             Dim txtquery As String
-            Dim Ds As New DataSet
             tblName = Replace(tblName, "'", "''")
             Select Case typ
                 Case 1
@@ -65,8 +62,7 @@ Partial Public Class comandatasetprocess
                 Case 5
                     txtquery = "select name as 'a'  FROM syscolumns WHERE [id] = OBJECT_ID('" + tblName + "') and name IN ('EXJOUR1','EXJOUR2','EXJOUR3','EXJOUR4','INJOUR1','INJOUR2','INJOUR3','INJOUR4')"
             End Select
-            Ds = sqlFn.ExecuteQuery(txtquery)
-            Return (Ds)
+            Return sqlFn.ExecuteQuery(txtquery)
 
         Catch ex As Exception
             Throw

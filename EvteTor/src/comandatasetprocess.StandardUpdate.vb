@@ -10,7 +10,6 @@ Partial Public Class comandatasetprocess
     ''' </summary>
     Public Function UpdateStandardflowprocess(ByVal standardType As String, ByVal qrytype As Integer, ByVal lsl As Double, ByVal offset As Double, ByVal usl As Double) As Integer
         Dim str As String
-        Dim i As Integer
         ' Each key chooses a table and a column prefix. Shims go to tbStandard_MLARecheck. Cam
         ' journals, cam bases and journals share tbStandard_Camshaft. Head height and head bore
         ' each have their own table.
@@ -168,8 +167,7 @@ Partial Public Class comandatasetprocess
 
         ' The single statement built for the chosen key and mode is sent as one command, so all
         ' points of a part change together in one statement.
-        i = sqlFn.ExecuteNonquery(str)
-        Return i
+        Return sqlFn.ExecuteNonquery(str)
     End Function
 
 #End Region

@@ -7,9 +7,7 @@ Partial Public Class comandatasetprocess
 'This method fills the measurement data of the given type for the specified date or engine number
 '**************************************************************************************
 Public Function fillTotalDataProcess(ByVal Type As Integer, ByVal qrytyp As Integer, ByVal engnum As String, ByVal dte As String) As DataSet
-    Dim ds As DataSet
     Try
-        ds = New DataSet
         Dim query As String
         ' Doubling each single quote keeps a quote inside the value from closing the SQL string
         ' literal. A value like A'B reaches the server as A''B and is compared as A'B.
@@ -99,8 +97,7 @@ Public Function fillTotalDataProcess(ByVal Type As Integer, ByVal qrytyp As Inte
                     query = "select identity(int,1,1) as 'No.',engnum as 'EngNum',left(dbdate,8) as 'Date',right(dbdate,8) as 'Time', cast(EXSHIM1 as decimal(10,3)) as ' 1',cast(EXSHIM2 as decimal(10,3)) as ' 2',cast(EXSHIM3 as decimal(10,3)) as ' 3',cast(EXSHIM4 as decimal(10,3)) as ' 4',cast(EXSHIM5 as decimal(10,3)) as ' 5',cast(EXSHIM6 as decimal(10,3)) as ' 6',cast(EXSHIM7 as decimal(10,3)) as ' 7',cast(EXSHIM8 as decimal(10,3)) as ' 8',cast(inSHIM1 as decimal(10,3)) as '1',cast(inSHIM2 as decimal(10,3)) as '2',cast(inSHIM3 as decimal(10,3)) as '3',cast(inSHIM4 as decimal(10,3)) as '4',cast(inSHIM5 as decimal(10,3)) as '5',cast(inSHIM6 as decimal(10,3)) as '6',cast(inSHIM7 as decimal(10,3)) as '7',cast(inSHIM8 as decimal(10,3)) as '8' into #datas from data where num='" & engnum & "' order by num;select * from #datas;drop table #datas;"
                 End If
         End Select
-        ds = sqlFn.ExecuteQuery(query)
-        fillTotalDataProcess = ds
+        Return sqlFn.ExecuteQuery(query)
     Catch e As Exception
         Throw
     End Try

@@ -14,18 +14,14 @@ Partial Public Class comandatasetprocess
             ' Both statements run in one batch, so this record's rank check is reset to 'N' by the
             ' same call.
             sqlStr = "update data set " & QuoteIdentifier(updateField) & "='" & Replace(updateval, "'", "''") & "' where num='" & Replace(engnum, "'", "''") & "';update tblRankCheck set Status='N' where num='" & Replace(engnum, "'", "''") & "'"
-            rankcheck = False
         End If
-        Dim i As Integer = sqlFn.ExecuteNonquery(sqlStr)
-        Return i
+        Return sqlFn.ExecuteNonquery(sqlStr)
     End Function
 
     Public Function fillColumnNamesProcess()
         Try
-            Dim ds As New DataSet
             Dim str As String = "SELECT name FROM syscolumns WHERE [id] = OBJECT_ID('data') and right(name,2)!= 'ok' and name != 'ALLJUDGE' and name != 'dbdate' and name != 'Engnum' and left(name,3) != 'EXT'  and left(name,3) != 'INT'  and left(name,5) != 'FiELD'  and left(name,2) != 'ON' and left(name,3) != 'NUM'  and left(name,5) != 'NOWON' and name != 'TEMP'  order  by name"
-            ds = sqlFn.ExecuteQuery(str)
-            Return ds
+            Return sqlFn.ExecuteQuery(str)
 
         Catch ex As Exception
             Throw
@@ -34,13 +30,11 @@ Partial Public Class comandatasetprocess
 
     Public Function fillspcDataProcess(ByVal fromdte As String, ByVal todte As String, ByVal columnname As String) As DataSet
         Try
-            Dim ds As New DataSet
             ' Style 111 renders dbdate as yyyy/mm/dd text, so fromdte and todte must use that same
             ' form for the string BETWEEN to match by date; both ends are inclusive. Null values
             ' come back as 0, and any error reaches the caller.
             Dim str As String = "select isnull(cast(" & QuoteIdentifier(columnname) & " as decimal(10,2)),'0') as " & QuoteIdentifier(columnname) & ",engnum from data where CONVERT(varchar(30), dbdate, 111) between '" & Replace(fromdte, "'", "''") & "' and '" & Replace(todte, "'", "''") & "' order by num desc"
-            ds = sqlFn.ExecuteQuery(str)
-            Return ds
+            Return sqlFn.ExecuteQuery(str)
         Catch ex As Exception
             Throw
         End Try
