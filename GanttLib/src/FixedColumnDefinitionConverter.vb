@@ -43,7 +43,7 @@ Public Class FixedColumnDefinitionConverter
                 d.Dump("Deserialized Object: " & ObjectDumper.Dumper.DumpObject(x))
                 x = New FixedColumnDefinition(x)
                 d.Dump("Returned Object: " & ObjectDumper.Dumper.DumpObject(x))
-                Return CType(x, FixedColumnDefinition)
+                Return x
             End If
             If TypeOf (value) Is Byte() Then
                 Dim x As Object = ObjectToString.DeserializeFromByteArray(CType(value, Byte()))
@@ -52,7 +52,7 @@ Public Class FixedColumnDefinitionConverter
                 d.Dump("Deserialized Object: " & ObjectDumper.Dumper.DumpObject(x))
                 x = New FixedColumnDefinition(x)
                 d.Dump("Returned Object: " & ObjectDumper.Dumper.DumpObject(x))
-                Return CType(x, FixedColumnDefinition)
+                Return x
             End If
             If TypeOf (value) Is FixedColumnDefinition Then
                 Return value

@@ -113,7 +113,6 @@ End Class
     End Sub
 
     Public Function Serialize() As String
-        Dim MyObject As Object = Me
         Dim MyBytes As Byte()
         Dim MyFormatter As Formatters.Soap.SoapFormatter
         Dim MyStream As IO.MemoryStream
@@ -418,7 +417,7 @@ End Class
         Try
             privNumberOfElements = info.GetInt32("privNumberOfElements")
 
-            Dim TypeName As String = CStr(info.GetString("privTypeName"))
+            Dim TypeName As String = info.GetString("privTypeName")
             Dim Tmp As Integer
 
             privInitialValue = info.GetValue("privInitialValue", Type.GetType(TypeName))

@@ -74,7 +74,7 @@ Imports ObjectDumper
             If privFixedFields.Count = 0 Then Return Ret
             ReDim Ret(privFixedFields.Count - 1)
             For i = 0 To privFixedFields.Count - 1
-                Ret(i) = CType(privFixedFields.Item(i), FixedColumnDefinition)
+                Ret(i) = privFixedFields.Item(i)
             Next i
             Return Ret
         End Get
@@ -101,7 +101,7 @@ Imports ObjectDumper
             If privItemFields.Count = 0 Then Return Ret
             ReDim Ret(privItemFields.Count - 1)
             For i = 0 To privItemFields.Count - 1
-                Ret(i) = CType(privItemFields.Item(i), ItemColumnDefinition)
+                Ret(i) = privItemFields.Item(i)
             Next i
             Return Ret
         End Get
@@ -451,7 +451,7 @@ Imports ObjectDumper
         If col < 0 Then Return Nothing
         ' With 2 fixed columns and 3 fields per item, col 7 becomes 5, and 5 Mod 3 = 2 picks the
         ' third field's name.
-        Return privItemFields(CInt(col Mod NumberOfFieldsForItem)).ColumnName
+        Return privItemFields(col Mod NumberOfFieldsForItem).ColumnName
 
     End Function
 
@@ -461,7 +461,7 @@ Imports ObjectDumper
         col -= NumberOfFixedFields
         If col < 0 Then Return -1
         ' In the same example, 5 \ 3 = 1, which is the second item counting from 0.
-        Return CInt(col \ NumberOfFieldsForItem)
+        Return col \ NumberOfFieldsForItem
 
     End Function
 #End Region

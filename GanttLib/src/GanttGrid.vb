@@ -82,8 +82,8 @@ Public Class GanttGrid
 
         Dim tStyle As DataGridTableStyle
         Dim tDataView As DataView
-        Dim tBoolTextBox As DataGridBoolColumnEx
-        Dim tTextBox As DataGridTextBoxColumnEx
+        Dim tBoolColumn As DataGridBoolColumnEx
+        Dim tTextColumn As DataGridTextBoxColumnEx
         Dim i, j As Integer
 
         If privGantt Is Nothing Then Exit Sub
@@ -103,23 +103,23 @@ Public Class GanttGrid
             ' Column styles are added in table column order, so a style index equals a table
             ' column index. ItemVisible and the drag handlers rely on this.
             If privGantt.FixedFieldDefinitions(i).Type Is GetType(Boolean) Then
-                tBoolTextBox = New DataGridBoolColumnEx(privGantt.FixedFieldDefinitions(i).Color)
-                tBoolTextBox.MappingName = privGantt.FixedFieldDefinitions(i).ColumnName
-                tBoolTextBox.HeaderText = privGantt.FixedFieldDefinitions(i).HeaderText
-                tBoolTextBox.ReadOnly = True
-                If privGantt.FixedFieldDefinitions(i).Hidden = True Then tBoolTextBox.Width = 0
+                tBoolColumn = New DataGridBoolColumnEx(privGantt.FixedFieldDefinitions(i).Color)
+                tBoolColumn.MappingName = privGantt.FixedFieldDefinitions(i).ColumnName
+                tBoolColumn.HeaderText = privGantt.FixedFieldDefinitions(i).HeaderText
+                tBoolColumn.ReadOnly = True
+                If privGantt.FixedFieldDefinitions(i).Hidden = True Then tBoolColumn.Width = 0
                 ' This runs after Hidden, so a non-negative PreferredWidth also sets the width of
                 ' a hidden fixed column. A negative one leaves the style's default width.
-                If privGantt.FixedFieldDefinitions(i).PreferredWidth >= 0 Then tBoolTextBox.Width = privGantt.FixedFieldDefinitions(i).PreferredWidth
-                tStyle.GridColumnStyles.Add(tBoolTextBox)
+                If privGantt.FixedFieldDefinitions(i).PreferredWidth >= 0 Then tBoolColumn.Width = privGantt.FixedFieldDefinitions(i).PreferredWidth
+                tStyle.GridColumnStyles.Add(tBoolColumn)
             Else
-                tTextBox = New DataGridTextBoxColumnEx
-                tTextBox.MappingName = privGantt.FixedFieldDefinitions(i).ColumnName
-                tTextBox.HeaderText = privGantt.FixedFieldDefinitions(i).HeaderText
-                tTextBox.ReadOnly = True
-                If privGantt.FixedFieldDefinitions(i).Hidden = True Then tTextBox.Width = 0
-                If privGantt.FixedFieldDefinitions(i).PreferredWidth >= 0 Then tTextBox.Width = privGantt.FixedFieldDefinitions(i).PreferredWidth
-                tStyle.GridColumnStyles.Add(tTextBox)
+                tTextColumn = New DataGridTextBoxColumnEx
+                tTextColumn.MappingName = privGantt.FixedFieldDefinitions(i).ColumnName
+                tTextColumn.HeaderText = privGantt.FixedFieldDefinitions(i).HeaderText
+                tTextColumn.ReadOnly = True
+                If privGantt.FixedFieldDefinitions(i).Hidden = True Then tTextColumn.Width = 0
+                If privGantt.FixedFieldDefinitions(i).PreferredWidth >= 0 Then tTextColumn.Width = privGantt.FixedFieldDefinitions(i).PreferredWidth
+                tStyle.GridColumnStyles.Add(tTextColumn)
             End If
 
         Next
@@ -128,38 +128,38 @@ Public Class GanttGrid
         For j = 1 To privGantt.NumberOfItems
             For i = 0 To privGantt.NumberOfFieldsForItem - 1
                 If privGantt.ItemFieldDefinitions(i).Type Is GetType(Boolean) Then
-                    tBoolTextBox = New DataGridBoolColumnEx(privGantt.ItemFieldDefinitions(i).Color)
-                    tBoolTextBox.MappingName = privGantt.FieldName(j - 1, i)
+                    tBoolColumn = New DataGridBoolColumnEx(privGantt.ItemFieldDefinitions(i).Color)
+                    tBoolColumn.MappingName = privGantt.FieldName(j - 1, i)
                     ' The argument is the item name, " - " and the field's column name.
-                    tBoolTextBox.HeaderText = privGantt.ItemFieldDefinitions(i).HeaderText(privGantt.ItemName(j - 1) & " - " & privGantt.ItemFieldDefinitions(i).ColumnName)
-                    tBoolTextBox.ReadOnly = privGantt.ItemFieldDefinitions(i).ReadOnly
+                    tBoolColumn.HeaderText = privGantt.ItemFieldDefinitions(i).HeaderText(privGantt.ItemName(j - 1) & " - " & privGantt.ItemFieldDefinitions(i).ColumnName)
+                    tBoolColumn.ReadOnly = privGantt.ItemFieldDefinitions(i).ReadOnly
                     ' For item fields, Hidden wins over PreferredWidth, and a negative
                     ' PreferredWidth falls back to ItemWidth.
                     If privGantt.ItemFieldDefinitions(i).Hidden = True Then
-                        tBoolTextBox.Width = 0
+                        tBoolColumn.Width = 0
                     Else
                         If privGantt.ItemFieldDefinitions(i).PreferredWidth >= 0 Then
-                            tBoolTextBox.Width = privGantt.ItemFieldDefinitions(i).PreferredWidth
+                            tBoolColumn.Width = privGantt.ItemFieldDefinitions(i).PreferredWidth
                         Else
-                            tBoolTextBox.Width = DefaultWidth
+                            tBoolColumn.Width = DefaultWidth
                         End If
                     End If
-                    tStyle.GridColumnStyles.Add(tBoolTextBox)
+                    tStyle.GridColumnStyles.Add(tBoolColumn)
                 Else
-                    tTextBox = New DataGridTextBoxColumnEx
-                    tTextBox.MappingName = privGantt.FieldName(j - 1, i)
-                    tTextBox.HeaderText = privGantt.ItemFieldDefinitions(i).HeaderText(privGantt.ItemName(j - 1) & " - " & privGantt.ItemFieldDefinitions(i).ColumnName)
-                    tTextBox.ReadOnly = privGantt.ItemFieldDefinitions(i).ReadOnly
+                    tTextColumn = New DataGridTextBoxColumnEx
+                    tTextColumn.MappingName = privGantt.FieldName(j - 1, i)
+                    tTextColumn.HeaderText = privGantt.ItemFieldDefinitions(i).HeaderText(privGantt.ItemName(j - 1) & " - " & privGantt.ItemFieldDefinitions(i).ColumnName)
+                    tTextColumn.ReadOnly = privGantt.ItemFieldDefinitions(i).ReadOnly
                     If privGantt.ItemFieldDefinitions(i).Hidden = True Then
-                        tTextBox.Width = 0
+                        tTextColumn.Width = 0
                     Else
                         If privGantt.ItemFieldDefinitions(i).PreferredWidth >= 0 Then
-                            tTextBox.Width = privGantt.ItemFieldDefinitions(i).PreferredWidth
+                            tTextColumn.Width = privGantt.ItemFieldDefinitions(i).PreferredWidth
                         Else
-                            tTextBox.Width = DefaultWidth
+                            tTextColumn.Width = DefaultWidth
                         End If
                     End If
-                    tStyle.GridColumnStyles.Add(tTextBox)
+                    tStyle.GridColumnStyles.Add(tTextColumn)
                 End If
             Next i
         Next j
