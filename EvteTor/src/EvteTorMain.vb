@@ -43,7 +43,7 @@ Public Class EvteTorMain
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Shows a spaced date, two spaces, then the 24-hour time, refreshed on every tick.
-        lblHeaderTime.Text = Format(Date.Now, "yyyy - MM - dd  HH:mm:ss").ToString
+        lblHeaderTime.Text = Format(Date.Now, "yyyy - MM - dd  HH:mm:ss")
     End Sub
 
     Private Sub EvteTorMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

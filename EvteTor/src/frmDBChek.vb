@@ -43,7 +43,7 @@ Public Class frmDBChek
         Me.Dispose()
         Application.Exit()
     End Sub
-    Private Sub txtKyePad_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtServername.KeyPress
+    Private Sub txtServername_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtServername.KeyPress
 
         Try
             loginclick = 1
@@ -59,7 +59,7 @@ Public Class frmDBChek
         End Try
     End Sub
 
-    Private Sub txtKyePad_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtServername.GotFocus
+    Private Sub txtServername_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtServername.GotFocus
         Try
             loginclick = 1
             If kepadon = False Then
@@ -240,12 +240,12 @@ Public Class frmDBChek
             objReader.Dispose()
             Dim Delimiter As String = ","
             ' The password is the rest of the line, commas included.
-            Dim ss As Object = Split(myvar, Delimiter, 4)
-            txtServername.Text = ss(0).ToString
-            txtDataBasename.Text = ss(1).ToString
+            Dim ss As String() = Split(myvar, Delimiter, 4)
+            txtServername.Text = ss(0)
+            txtDataBasename.Text = ss(1)
 
-            txtusername.Text = ss(2).ToString
-            txtpassword.Text = ss(3).ToString.Trim
+            txtusername.Text = ss(2)
+            txtpassword.Text = ss(3).Trim
 
         Catch ex As Exception
 
