@@ -234,7 +234,7 @@ Public Class GanttGrid
         objToolTip.SetToolTip(Me, Description)
     End Sub
 
-    Private Sub objDataGridEx_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+    Private Sub GanttGrid_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         ' Only the right button starts a drag, so the left button keeps normal cell selection.
         If (e.Button And MouseButtons.Right) <> MouseButtons.Right Then Exit Sub
         If privGantt Is Nothing Then Exit Sub
@@ -264,7 +264,7 @@ Public Class GanttGrid
         Me.AddCustomDataTableStyle()
     End Sub
 
-    Private Sub objDataGridEx_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter, MyBase.DragOver
+    Private Sub GanttGrid_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter, MyBase.DragOver
         If sender IsNot Me Then
             e.Effect = DragDropEffects.None
             Exit Sub
@@ -302,7 +302,7 @@ Public Class GanttGrid
 
 
     End Sub
-    Private Sub objDataGridEx_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
+    Private Sub GanttGrid_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
 
         Dim row, col As Integer
 
