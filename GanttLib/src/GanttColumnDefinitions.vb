@@ -248,6 +248,7 @@ End Class
         privName = CStr(Dumper.GetFieldValue(obj, "privName"))
         privType = CType(Dumper.GetFieldValue(obj, "privType"), System.Type)
         privHidden = CInt(Dumper.GetFieldValue(obj, "privHidden"))
+        privPreferredWidth = CInt(Dumper.GetFieldValue(obj, "privPreferredWidth"))
         privColor = Dumper.GetFieldValue(obj, "privColor")
         privHeaderFunction = Nothing
     End Sub

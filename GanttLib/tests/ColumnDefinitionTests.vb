@@ -13,6 +13,7 @@ Public Class ColumnDefinitionTests
         Dim Definition As FixedColumnDefinition = Fixed()(1)
         Definition.Color = Color.Khaki
         Definition.Hidden = True
+        Definition.PreferredWidth = 40
         Dim Converter As TypeConverter = TypeDescriptor.GetConverter(Definition)
         Assert.IsType(Of FixedColumnDefinitionConverter)(Converter)
         Assert.True(Converter.CanConvertFrom(GetType(String)))
@@ -25,6 +26,7 @@ Public Class ColumnDefinitionTests
             Assert.Equal(GetType(Integer), Back.Type)
             Assert.True(Back.Hidden)
             Assert.Equal(Color.Khaki.ToArgb(), Back.Color.ToArgb())
+            Assert.Equal(40, Back.PreferredWidth)
             Assert.Equal(4, Back.NumberOfElements)
             Assert.Equal(9, Back.InitialValue)
             Assert.True(Back.IsTimeColumn)
@@ -42,6 +44,7 @@ Public Class ColumnDefinitionTests
             Assert.Equal("Note", Back.ColumnName)
             Assert.Equal(GetType(String), Back.Type)
             Assert.True(Back.Hidden)
+            Assert.Equal(30, Back.PreferredWidth)
             Assert.True(Back.AllowDbNull)
             Assert.True(Back.ReadOnly)
             Assert.Equal("-", Back.DefaultValue)
